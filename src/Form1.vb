@@ -25,13 +25,15 @@ Public Class Form1
     Private Sub Label1A_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label1A.Paint
         Dim cr As New SolidBrush(Color1)
         '塗りつぶす
-        e.Graphics.FillEllipse(cr, 0, 0, e.ClipRectangle.Width, e.ClipRectangle.Height)
+        e.Graphics.FillEllipse(cr, 0, 0, Label1A.Width, Label1A.Height)
+        cr.Dispose()
 
     End Sub
     Private Sub Label2A_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Label2A.Paint
         Dim cr As New SolidBrush(Color2)
         '塗りつぶす
-        e.Graphics.FillEllipse(cr, 0, 0, e.ClipRectangle.Width, e.ClipRectangle.Height)
+        e.Graphics.FillEllipse(cr, 0, 0, Label2A.Width, Label2A.Height)
+        cr.Dispose()
     End Sub
 
     Private Sub OpenCloseBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenCloseBtn.Click
