@@ -16,7 +16,7 @@ Public Class Form1
         For z As Integer = 0 To 15
             IdNum.Items.Add(Hex(z))
         Next
-        IdNum.SelectedIndex() = 0
+        IdNum.SelectedIndex = 0
         Color1 = System.Drawing.Color.LightGray
         Color2 = System.Drawing.Color.LightGray
 
