@@ -1,5 +1,5 @@
 ''' <summary>
-''' Holds no members; nothing in the shown code refers to it.
+''' Holds no members; nothing refers to it.
 ''' </summary>
 Public Class PlaceholderClass
 
